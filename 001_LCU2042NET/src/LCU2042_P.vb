@@ -54,9 +54,7 @@ Public Class LCU2042_P
         pState.RX_FCur = Settings.Load("RxFrq", 1200000000, False)
         pState.RX_IF70 = Settings.Load("RxIF70", False, False)
         pState.RX_SInv = Settings.Load("RxSInv", False, False)
-        ' CLng rounds half to even, so a stored 28.5 becomes 28 and 29.5 becomes 30 before the
-        ' value is kept as a Double.
-        pState.RX_GCur = CLng(Settings.Load("RxGain", 28, False))
+        pState.RX_GCur = Settings.Load("RxGain", 28, False)
 
         ' Must be allocated before the indexed loads below. The three slots are 0 to 2, and only 0
         ' and 1 are loaded here.
