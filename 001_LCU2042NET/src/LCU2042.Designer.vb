@@ -84,7 +84,7 @@ Partial Class LCU2042
         '
         'StsSer
         '
-        Me.StsSer.AutoSize = False
+        Me.StsSer.AutoSize = True
         Me.StsSer.AutoToolTip = True
         Me.StsSer.BackColor = System.Drawing.SystemColors.ControlLight
         Me.StsSer.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
@@ -99,7 +99,7 @@ Partial Class LCU2042
         '
         'StsRIF
         '
-        Me.StsRIF.AutoSize = False
+        Me.StsRIF.AutoSize = True
         Me.StsRIF.AutoToolTip = True
         Me.StsRIF.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
         Me.StsRIF.BorderSides = CType((((System.Windows.Forms.ToolStripStatusLabelBorderSides.Left Or System.Windows.Forms.ToolStripStatusLabelBorderSides.Top) _
@@ -119,7 +119,7 @@ Partial Class LCU2042
         '
         'StsRIn
         '
-        Me.StsRIn.AutoSize = False
+        Me.StsRIn.AutoSize = True
         Me.StsRIn.AutoToolTip = True
         Me.StsRIn.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
         Me.StsRIn.BorderSides = CType((((System.Windows.Forms.ToolStripStatusLabelBorderSides.Left Or System.Windows.Forms.ToolStripStatusLabelBorderSides.Top) _
@@ -151,7 +151,7 @@ Partial Class LCU2042
         '
         'StsTIF
         '
-        Me.StsTIF.AutoSize = False
+        Me.StsTIF.AutoSize = True
         Me.StsTIF.AutoToolTip = True
         Me.StsTIF.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(192, Byte), Integer))
         Me.StsTIF.BorderSides = CType((((System.Windows.Forms.ToolStripStatusLabelBorderSides.Left Or System.Windows.Forms.ToolStripStatusLabelBorderSides.Top) _
@@ -171,7 +171,7 @@ Partial Class LCU2042
         '
         'StsTIn
         '
-        Me.StsTIn.AutoSize = False
+        Me.StsTIn.AutoSize = True
         Me.StsTIn.AutoToolTip = True
         Me.StsTIn.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(192, Byte), Integer))
         Me.StsTIn.BorderSides = CType((((System.Windows.Forms.ToolStripStatusLabelBorderSides.Left Or System.Windows.Forms.ToolStripStatusLabelBorderSides.Top) _

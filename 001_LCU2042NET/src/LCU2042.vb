@@ -196,11 +196,11 @@ Public Class LCU2042
         TrkTxO.Maximum = LCU_P.GetTxGainMax(1) * 10
         TrkTxI.Value = LCU_P.GetTxGain(0) * 10
         TrkTxO.Value = LCU_P.GetTxGain(1) * 10
-        ' The base width fits the Rx digits and the memory buttons; the Tx digits add their own
-        ' width plus 10 only when transmit is enabled.
-        Me.Width = 4 + FrqRx.Size.Width + Mem0.Width + 18
+        ' The base width ends past the memory buttons, right of the Rx digits; with transmit
+        ' enabled it ends past the ATN box, the last of the Tx controls.
+        Me.Width = Mem0.Right + 18
         If pTXE Then
-            Me.Width = Me.Width + FrqTx.Size.Width + 10
+            Me.Width = StsAtt.Right + 18
             StatusStrip.Refresh()
         End If
         TrkTxI.Enabled = pTXE
@@ -257,8 +257,8 @@ Public Class LCU2042
         FrqRx = New RxControl.Digits(Me, 20, 24, 4, 4, Color.Black, Color.Green, False, 11, True, False, pMouSel)
         AddHandler FrqRx.ValueChanged, AddressOf FrqRxChanged
         AddHandler FrqRx.DigitChanged, AddressOf FrqRxChanged
-        ' The Tx digits are placed 26 pixels to the right of the Rx digits.
-        FrqTx = New RxControl.Digits(Me, 40, 24, 4, FrqRx.Size.Width + 26, Color.Black, Color.Red, False, 11, True, False, pMouSel)
+        ' The Tx digits are placed 6 pixels to the right of the memory buttons.
+        FrqTx = New RxControl.Digits(Me, 40, 24, 4, Mem0.Right + 6, Color.Black, Color.Red, False, 11, True, False, pMouSel)
         AddHandler FrqTx.ValueChanged, AddressOf FrqTxChanged
         AddHandler FrqTx.DigitChanged, AddressOf FrqTxChanged
         FrqRx.MaxValue = LCU_P.GetRxFreqMax()
