@@ -42,9 +42,13 @@ Public Class LinkTests
             ' Within the driver's limits but refused by the unit (NAK): False, cache kept.
             Assert.False(LCU_P.SetRxGain(45))
             Assert.Equal(28.0, LCU_P.GetRxGain())
+            Assert.True(LCU_P.SetTxEnable(True))
+            Assert.True(LCU_P.SetTxAttOut(False))
             Assert.True(LCU_P.SaveMemory(2))
             Assert.True(LCU_P.SetRxFreq(1100000000L))
             Assert.True(LCU_P.SetRxSInv(False))
+            Assert.True(LCU_P.SetTxEnable(False))
+            Assert.True(LCU_P.SetTxAttOut(True))
             Assert.True(LCU_P.LoadMemory(2))
             Assert.Equal(1234567800L, LCU_P.GetRxFreq())
             Assert.Equal(1500000000L, LCU_P.GetTxFreq())
@@ -52,6 +56,8 @@ Public Class LinkTests
             Assert.True(LCU_P.GetTxIF70())
             Assert.Equal(2.5, LCU_P.GetTxGain(0))
             Assert.Equal(28.0, LCU_P.GetRxGain())
+            Assert.True(LCU_P.GetTxEnable())
+            Assert.False(LCU_P.GetTxAttOut())
             Assert.False(LCU_P.LoadMemory(6))
             LCU_P.Close()
         End Using

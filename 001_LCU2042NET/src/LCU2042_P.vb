@@ -628,10 +628,11 @@ Public Class LCU2042_P
     End Function
 
     ''' <summary>
-    ''' Unlike the other readers, this one leaves pState.TX_AttO unchanged.
+    ''' SetBoolean sends "1" for True, which GetBoolean reads as False, hence the Not.
     ''' </summary>
     Private Function _GetTxAttOut() As Boolean
-        _GetTxAttOut = GetBoolean("TGa", "?")
+        pState.TX_AttO = Not GetBoolean("TGa", "?")
+        Return pState.TX_AttO
     End Function
 
     Public Function GetTxAttOut() As Boolean
@@ -639,7 +640,7 @@ Public Class LCU2042_P
     End Function
 
     Private Function _GetTxEnable() As Boolean
-        pState.TX_EnaO = GetBoolean("TTt", "?")
+        pState.TX_EnaO = Not GetBoolean("TTt", "?")
         Return pState.TX_EnaO
     End Function
 
@@ -705,7 +706,7 @@ Public Class LCU2042_P
 
     ''' <summary>
     ''' Refreshes the cache after a preset recall. Each reader stores whatever it parsed, so a
-    ''' missed reply leaves True or 0 in the cache.
+    ''' missed reply leaves True (False for TTt and TGa) or 0 in the cache.
     ''' </summary>
     Private Function GetAll() As Boolean
 
