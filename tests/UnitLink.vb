@@ -10,11 +10,17 @@ Public Class UnitLink
     Public ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
     Public ReadOnly AppName As String = "TEST_" & Guid.NewGuid().ToString("N")
     Private Socat As Process
+    Private Trace As New List(Of String)
 
     Public Sub New(Optional ByVal Address As Integer = 1)
         Directory.CreateDirectory(Dir)
         Dim Unit As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LCU2042Unit.exe")
-        Socat = Process.Start("socat", "pty,raw,echo=0,link=" & Dir & "/COM1 ""EXEC:mono " & Unit & " " & Address & """")
+        Dim Info As New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & Dir & "/COM1 ""EXEC:mono " & Unit & " " & Address & """")
+        Info.UseShellExecute = False
+        Info.RedirectStandardError = True
+        Socat = Process.Start(Info)
+        AddHandler Socat.ErrorDataReceived, Sub(sender, e) If e.Data IsNot Nothing Then SyncLock Trace : Trace.Add(e.Data) : End SyncLock
+        Socat.BeginErrorReadLine()
         Dim Limit As Date = Now.AddSeconds(10)
         While Not File.Exists(Dir & "/COM1") And Now < Limit
             Threading.Thread.Sleep(50)
@@ -28,6 +34,15 @@ Public Class UnitLink
         End Get
     End Property
 
+    ''' <summary>The last value the unit took for Cmd, from its trace ("" for none).</summary>
+    Public Function Held(ByVal Cmd As String) As String
+        Threading.Thread.Sleep(200)
+        SyncLock Trace
+            Dim Last As String = Trace.FindLast(Function(Line) Line.StartsWith(Cmd & "="))
+            Return If(Last Is Nothing, "", Last.Substring(Cmd.Length + 1))
+        End SyncLock
+    End Function
+
     Public Function Settings() As RxControl.Settings
         Return New RxControl.Settings(AppName, "SOFTWARE\RxControl")
     End Function
@@ -40,8 +55,14 @@ Public Class UnitLink
         Return LCU_P
     End Function
 
+    ''' <summary>Stops (or lets go on) the unit, so that it gives no reply meanwhile.</summary>
+    Public Sub Pause(ByVal Paused As Boolean)
+        Run("pkill", If(Paused, "-STOP", "-CONT") & " -P " & Socat.Id).WaitForExit()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
-        Socat.Kill()
+        ' socat ends with the unit.
+        Run("pkill", "-KILL -P " & Socat.Id).WaitForExit()
         Socat.WaitForExit()
         Directory.Delete(Dir, True)
     End Sub

@@ -3,6 +3,7 @@
 ' requests STX, address, command, data, ETX, XOR checksum; replies ACK or NAK, address, command,
 ' data, ETX, XOR checksum. Data "?" reads a value, ">" and "<" its lower and upper limit, anything
 ' else sets it. It answers its own address (first argument, default 1) and the id address "o".
+' Each value it takes is traced on standard error as Cmd=Data.
 Imports System.Globalization
 
 Module Unit
@@ -76,6 +77,7 @@ Module Unit
         If Cmd = "SCs" Or Cmd = "SCg" Then
             Dim n As Integer
             If Not Integer.TryParse(Dat, n) OrElse n < 0 OrElse n > 5 Then Return False
+            Console.Error.WriteLine(Cmd & "=" & Dat)
             If Cmd = "SCs" Then
                 Presets(n) = New Dictionary(Of String, String)(Values)
             Else
@@ -101,6 +103,7 @@ Module Unit
             Return False
         End If
         Values(Cmd) = Dat
+        Console.Error.WriteLine(Cmd & "=" & Dat)
         Return True
     End Function
 
