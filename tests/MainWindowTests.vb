@@ -2,24 +2,11 @@ Imports LCU2042.NET
 
 ''' <summary>The main window against the unit stand-in, driven through its controls.</summary>
 Public Class MainWindowTests
-    ''' <summary>
-    ''' Starts the main window under the default name on the link, with the settings a user saved;
-    ''' Fresh drops what earlier runs saved.
-    ''' </summary>
-    Private Function Start(ByVal Link As UnitLink, Optional ByVal TxEnable As Boolean = False, Optional ByVal Fresh As Boolean = True) As LCU2042.NET.LCU2042
-        If Fresh Then Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\RxControl\LCU2042", False)
-        Dim Saved As New RxControl.Settings("LCU2042", "SOFTWARE\RxControl")
-        Saved.Save("Serial", Link.PortName)
-        Saved.Save("TxEnable", TxEnable)
-        Dim Window As New LCU2042.NET.LCU2042()
-        Ui.Show(Window)
-        Return Window
-    End Function
 
     <Fact>
     Public Sub StartShowsTheUnitsState()
         Using Link As New UnitLink()
-            Dim Window As LCU2042.NET.LCU2042 = Start(Link)
+            Dim Window As LCU2042.NET.LCU2042 = Link.Start()
             Dim FrqRx As RxControl.Digits = Field(Window, "FrqRx")
             Assert.Equal("_1200000000", Shown(FrqRx))
             Assert.Equal(280, Window.TrkRx.Value)
@@ -38,7 +25,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub RxFrequencyFromTheDigits()
         Using Link As New UnitLink()
-            Dim Window As LCU2042.NET.LCU2042 = Start(Link)
+            Dim Window As LCU2042.NET.LCU2042 = Link.Start()
             Dim FrqRx As RxControl.Digits = Field(Window, "FrqRx")
             Dim Box As TextBox() = Boxes(FrqRx)
             Click(Box(7))
@@ -72,10 +59,10 @@ Public Class MainWindowTests
     <Fact>
     Public Sub TxFrequencyOnlyWithTransmitEnabled()
         Using Link As New UnitLink()
-            Dim Window As LCU2042.NET.LCU2042 = Start(Link)
+            Dim Window As LCU2042.NET.LCU2042 = Link.Start()
             Assert.False(Boxes(Field(Window, "FrqTx"))(7).Enabled)
             Window.Close()
-            Window = Start(Link, TxEnable:=True)
+            Window = Link.Start(TxEnable:=True)
             Dim FrqTx As RxControl.Digits = Field(Window, "FrqTx")
             Dim Box As TextBox() = Boxes(FrqTx)
             Assert.True(Box(7).Enabled)
@@ -90,7 +77,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub RxIfAndInversionLabels()
         Using Link As New UnitLink()
-            Dim Window As LCU2042.NET.LCU2042 = Start(Link)
+            Dim Window As LCU2042.NET.LCU2042 = Link.Start()
             Assert.False(Window.StsTIF.Visible)
             Click(Window.StsRIF)
             Assert.Equal("Rx IF:  70Mhz", Window.StsRIF.Text)
@@ -105,7 +92,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub TxLabelsAndAttenuator()
         Using Link As New UnitLink()
-            Dim Window As LCU2042.NET.LCU2042 = Start(Link, TxEnable:=True)
+            Dim Window As LCU2042.NET.LCU2042 = Link.Start(TxEnable:=True)
             Click(Window.StsTIF)
             Assert.Equal("Tx IF:  70Mhz", Window.StsTIF.Text)
             Assert.Equal("0", Link.Held("TFi"))
@@ -125,7 +112,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub GainTrackBars()
         Using Link As New UnitLink()
-            Dim Window As LCU2042.NET.LCU2042 = Start(Link, TxEnable:=True)
+            Dim Window As LCU2042.NET.LCU2042 = Link.Start(TxEnable:=True)
             Dim Tips As ToolTip = Field(Window, "Tooltip")
             Window.TrkRx.Focus()
             Keys("Right")
@@ -146,7 +133,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub MemoryPresetSavedWithShiftAndRecalled()
         Using Link As New UnitLink()
-            Dim Window As LCU2042.NET.LCU2042 = Start(Link)
+            Dim Window As LCU2042.NET.LCU2042 = Link.Start()
             Click(Window.StsRIF)
             Click(Window.Mem2, "shift")
             Assert.Equal("2", Link.Held("SCs"))
@@ -166,7 +153,7 @@ Public Class MainWindowTests
     Public Sub ClosingSavesTheStateAndTheNextStartRestoresIt()
         Dim Top As Integer
         Using Link As New UnitLink()
-            Dim Window As LCU2042.NET.LCU2042 = Start(Link)
+            Dim Window As LCU2042.NET.LCU2042 = Link.Start()
             Click(Boxes(Field(Window, "FrqRx"))(7))
             Keys("Up")
             Click(Window.StsRIn)
@@ -176,7 +163,7 @@ Public Class MainWindowTests
             Window.Close()
         End Using
         Using Link As New UnitLink()
-            Dim Window As LCU2042.NET.LCU2042 = Start(Link, Fresh:=False)
+            Dim Window As LCU2042.NET.LCU2042 = Link.Start(Fresh:=False)
             Assert.Equal("_1200001000", Shown(Field(Window, "FrqRx")))
             Assert.Equal("INV", Window.StsRIn.Text)
             Assert.Equal(281, Window.TrkRx.Value)
@@ -193,11 +180,10 @@ Public Class MainWindowTests
         Using Link As New UnitLink()
             Call New RxControl.Settings("LCU2042", "SOFTWARE\RxControl").Save("Serial", Link.Dir & "/NONE")
             Call New RxControl.Settings("LCU2042_BENCH", "SOFTWARE\RxControl").Save("Serial", Link.PortName)
-            Dim Program As Process = Run("mono", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LCU2042NET.exe") & " bench")
-            Dim Search As Process = Run("timeout", "30 xdotool search --sync --name ^LCU2042_BENCH$")
-            Search.WaitForExit()
-            Program.Kill()
-            Assert.Equal(0, Search.ExitCode)
+            Dim Started As Process = Program("bench")
+            Dim Found As Boolean = WaitFor("^LCU2042_BENCH$")
+            Started.Kill()
+            Assert.True(Found)
         End Using
     End Sub
 End Class

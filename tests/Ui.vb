@@ -14,11 +14,43 @@ Public Module Ui
     End Sub
 
     ''' <summary>Starts a program directly, not through a shell.</summary>
-    Public Function Run(ByVal File As String, ByVal Args As String) As Process
+    Public Function Run(ByVal File As String, ByVal Args As String, Optional ByVal Capture As Boolean = False) As Process
         Dim Info As New ProcessStartInfo(File, Args)
         Info.UseShellExecute = False
+        Info.RedirectStandardOutput = Capture
         Return Process.Start(Info)
     End Function
+
+    ''' <summary>Starts the program as a user does, with NAME as its argument.</summary>
+    Public Function Program(ByVal Name As String) As Process
+        Return Run("mono", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LCU2042NET.exe") & " " & Name)
+    End Function
+
+    ''' <summary>Waits up to 30 seconds for a window whose title matches Title, and gives it the keyboard.</summary>
+    Public Function WaitFor(ByVal Title As String) As Boolean
+        Dim Search As Process = Run("timeout", "30 xdotool search --sync --onlyvisible --name """ & Title & """ windowfocus --sync")
+        Search.WaitForExit()
+        Pump()
+        Return Search.ExitCode = 0
+    End Function
+
+    ''' <summary>
+    ''' Runs Act on the first T window that opens while Trigger runs, inside its modal loop. Act
+    ''' records what it finds and closes the window; asserts come after.
+    ''' </summary>
+    Public Sub OnDialog(Of T As Form)(ByVal Trigger As Action, ByVal Act As Action(Of T))
+        Dim Tick As New Timer()
+        Tick.Interval = 300
+        AddHandler Tick.Tick, Sub()
+                                  Dim Dialog As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                  If Dialog Is Nothing OrElse Not Dialog.Visible Then Return
+                                  Tick.Stop()
+                                  Act(Dialog)
+                              End Sub
+        Tick.Start()
+        Trigger()
+        Tick.Dispose()
+    End Sub
 
     Public Sub Xdo(ByVal Args As String)
         Run("xdotool", Args).WaitForExit()

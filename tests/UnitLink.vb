@@ -47,6 +47,20 @@ Public Class UnitLink
         Return New RxControl.Settings(AppName, "SOFTWARE\RxControl")
     End Function
 
+    ''' <summary>
+    ''' Starts the main window under the default name on the link, with the settings a user saved;
+    ''' Fresh drops what earlier runs saved.
+    ''' </summary>
+    Public Function Start(Optional ByVal TxEnable As Boolean = False, Optional ByVal Fresh As Boolean = True) As LCU2042.NET.LCU2042
+        If Fresh Then Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\RxControl\LCU2042", False)
+        Dim Saved As New RxControl.Settings("LCU2042", "SOFTWARE\RxControl")
+        Saved.Save("Serial", PortName)
+        Saved.Save("TxEnable", TxEnable)
+        Dim Window As New LCU2042.NET.LCU2042()
+        Ui.Show(Window)
+        Return Window
+    End Function
+
     ''' <summary>A driver opened on the unit and initialised from this link's settings.</summary>
     Public Function Driver() As LCU2042.NET.LCU2042_P
         Dim LCU_P As New LCU2042.NET.LCU2042_P(Settings())
