@@ -12,8 +12,8 @@ Public Class Settings
     End Sub
 
     ''' <summary>
-    ''' Gives the stored value, or DefaultValue where none is stored. With Create set, a missing value is
-    ''' stored as Default.
+    ''' Gives the stored value, or DefaultValue where none is stored. With Create set, the value given
+    ''' is saved too, so a missing one is written as DefaultValue.
     ''' </summary>
     Public Function Load(ByVal Name As String, ByVal DefaultValue As Object, ByVal Create As Boolean) As Object
         Dim Key As RegistryKey = Registry.CurrentUser.CreateSubKey(pKey)
