@@ -28,6 +28,7 @@ Public Class DialogTests
         Using Link As New UnitLink()
             Dim Window As LCU2042.NET.LCU2042 = Link.Start(TxEnable:=True)
             Dim Seen As New List(Of String)
+            Dim Whole As Boolean
             OnDialog(Of LCUConf)(Sub() Click(Window.StsCom),
                                  Sub(Conf)
                                      Seen.Add(String.Join(" ", Conf.ComNam.Text, Conf.ComPrt.Value, Conf.ComAdr.Value, Conf.TxEn.Checked, Conf.MouSel.Checked, Conf.lTst.Text))
@@ -41,9 +42,11 @@ Public Class DialogTests
                                      Conf.ComAdr.Value = 1
                                      Conf.bTst.PerformClick()
                                      Seen.Add(Conf.lTst.Text)
+                                     Whole = Conf.ClientRectangle.Contains(Conf.Cancel.Bounds) AndAlso Conf.ClientRectangle.Contains(Conf.OK.Bounds)
                                      Conf.Cancel.PerformClick()
                                  End Sub)
             Assert.Equal({Link.PortName & " 1 1 True False OK", "Err. Comm", "Err. Unit", "OK"}, Seen)
+            Assert.True(Whole, "Cancel and OK lie inside the dialog's client area")
             ' Back in the main window, on the link it had.
             Assert.Equal("LCU2042", Window.Text)
             Click(Window.StsRIF)

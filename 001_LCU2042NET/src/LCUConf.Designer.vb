@@ -165,6 +165,7 @@ Partial Class LCUConf
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.Cancel
         Me.ClientSize = New System.Drawing.Size(232, 88)
+        Me.Text = "Configuration"
         Me.ControlBox = False
         Me.Controls.Add(Me.MouSel)
         Me.Controls.Add(Me.g2)
@@ -173,7 +174,6 @@ Partial Class LCUConf
         Me.Controls.Add(Me.OK)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
         Me.Name = "LCUConf"
-        Me.Text = "Configuration"
         Me.g1.ResumeLayout(False)
         CType(Me.ComAdr, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.ComPrt, System.ComponentModel.ISupportInitialize).EndInit()
