@@ -28,8 +28,14 @@ Public Module Ui
 
     ''' <summary>Waits up to 30 seconds for a window whose title matches Title, and gives it the keyboard.</summary>
     Public Function WaitFor(ByVal Title As String) As Boolean
-        Dim Search As Process = Run("timeout", "30 xdotool search --sync --onlyvisible --name """ & Title & """ windowfocus --sync")
-        Search.WaitForExit()
+        ' xdotool's search stops on an X error when a window goes while it walks the tree, as the
+        ' program's windows do while it starts: search again until the 30 seconds are out.
+        Dim Limit As Date = Now.AddSeconds(30)
+        Dim Search As Process
+        Do
+            Search = Run("timeout", "30 xdotool search --sync --onlyvisible --name """ & Title & """ windowfocus --sync")
+            Search.WaitForExit()
+        Loop While Search.ExitCode <> 0 AndAlso Now < Limit
         Pump()
         Return Search.ExitCode = 0
     End Function
