@@ -73,5 +73,15 @@ Public Class LinkTests
             Assert.False(LCU_P.IsInit())
             LCU_P.Close()
         End Using
+        ' The id reply's checksum is NAK's code, and the unit goes silent after its serial number:
+        ' the reply is still an ACK, and the first frequency limit with no reply fails Init.
+        Using Link As New UnitLink(Replies:=UnitLink.Frame("o0LCU2042 V1.0H") & UnitLink.Frame("1SSsOK") & UnitLink.Frame("1SLs20420117"))
+            Dim LCU_P As New LCU2042.NET.LCU2042_P(Link.Settings())
+            Assert.True(LCU_P.Open(Link.PortName, 1, 9600, 1))
+            Assert.False(LCU_P.Init(True))
+            Assert.Equal("LCU2042 V1.0H", LCU_P.GetId())
+            Assert.Equal("20420117", LCU_P.GetSerial())
+            LCU_P.Close()
+        End Using
     End Sub
 End Class

@@ -12,10 +12,16 @@ Public Class UnitLink
     Private Socat As Process
     Private Trace As New List(Of String)
 
-    Public Sub New(Optional ByVal Address As Integer = 1)
+    ''' <summary>With Replies, a unit that sends just those frames once it is spoken to, then only listens.</summary>
+    Public Sub New(Optional ByVal Address As Integer = 1, Optional ByVal Replies As String = Nothing)
         Directory.CreateDirectory(Dir)
         Dim Unit As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LCU2042Unit.exe")
-        Dim Info As New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & Dir & "/COM1 ""EXEC:mono " & Unit & " " & Address & """")
+        Dim Peer As String = "EXEC:mono " & Unit & " " & Address
+        If Replies IsNot Nothing Then
+            File.WriteAllText(Dir & "/replies", Replies, Text.Encoding.ASCII)
+            Peer = "SYSTEM:head -c 1 >/dev/null; cat " & Dir & "/replies; cat >/dev/null"
+        End If
+        Dim Info As New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & Dir & "/COM1 """ & Peer & """")
         Info.UseShellExecute = False
         Info.RedirectStandardError = True
         Socat = Process.Start(Info)
@@ -41,6 +47,12 @@ Public Class UnitLink
             Dim Last As String = Trace.FindLast(Function(Line) Line.StartsWith(Cmd & "="))
             Return If(Last Is Nothing, "", Last.Substring(Cmd.Length + 1))
         End SyncLock
+    End Function
+
+    ''' <summary>A reply frame as the unit sends it: ACK, Body (address, command, data), ETX, XOR checksum.</summary>
+    Public Shared Function Frame(ByVal Body As String) As String
+        Dim Reply As String = Chr(6) & Body & Chr(3)
+        Return Reply & Chr(Reply.Aggregate(0, Function(Sum, c) Sum Xor AscW(c)))
     End Function
 
     Public Function Settings() As RxControl.Settings

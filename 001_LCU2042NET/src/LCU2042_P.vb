@@ -358,7 +358,8 @@ Public Class LCU2042_P
             Exit Function
         End If
 
-        Pos = R_Renamed.IndexOf(NCK, 0)
+        ' ACK or NAK is looked for before ETX only, as the checksum after it may have either code.
+        Pos = R_Renamed.IndexOf(NCK, 0, Len(R_Renamed) - 2)
         If Pos >= 0 Then
             Gap = Gap + Pos
             pAck = False
@@ -368,7 +369,7 @@ Public Class LCU2042_P
         End If
 
         'pos
-        Pos = R_Renamed.IndexOf(ACK, 0)
+        Pos = R_Renamed.IndexOf(ACK, 0, Len(R_Renamed) - 2)
         If Pos >= 0 Then
             Gap = Gap + Pos
             pAck = True
@@ -384,7 +385,10 @@ Public Class LCU2042_P
     End Function
 
     Private Function GetLong(Cmd As String, Dat As String) As Long
-        GetLong = CType(CmdProcess(pState.ADR, Cmd, Dat, 500), Int64)
+        Dim tmp As String = CType(CmdProcess(pState.ADR, Cmd, Dat, 500), String)
+        ' No reply has left pAck False; as in GetDouble, it gives 0.
+        If tmp = "" Then Return Nothing
+        GetLong = CType(tmp, Int64)
     End Function
 
     Private Function GetDouble(Cmd As String, Dat As String) As Double
