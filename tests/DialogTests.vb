@@ -16,6 +16,14 @@ Public Class DialogTests
                                       Stat.Close()
                                   End Sub)
             Assert.Equal("5.02V -4.98V 15.10V -14.93V 2.48V LCK LCK Syn LCK Osc LCK Syn LCK Osc", Shown)
+            ' A unit that does not reply shows no lock as held.
+            Link.Pause(True)
+            OnDialog(Of LCUState)(Sub() Click(Window.StsSer),
+                                  Sub(Stat)
+                                      Shown = Stat.TCXLck.Text & " " & Stat.TXOLck.Text
+                                      Stat.Close()
+                                  End Sub)
+            Assert.Equal("??? ??? Osc", Shown)
             Dim Locked As MethodInfo = GetType(LCUState).GetMethod("Locked", BindingFlags.NonPublic Or BindingFlags.Instance)
             Assert.Equal("ERR", Locked.Invoke(New LCUState(), {1}))
             Assert.Equal("???", Locked.Invoke(New LCUState(), {2}))

@@ -653,7 +653,8 @@ Public Class LCU2042_P
     End Function
 
     ''' <summary>
-    ''' Live readings, never cached. They return 0 on no reply or a "#" reading.
+    ''' Live readings, never cached. They return 0 on no reply or a "#" reading, but the lock
+    ''' readings, where 0 means locked, return -1 then.
     ''' </summary>
     Public Function GetUnitTemp() As Double
         Return GetDouble("Stt", "?")
@@ -668,27 +669,33 @@ Public Class LCU2042_P
     End Function
 
     Public Function GetTcxoLock() As Double
-        Return GetDouble("Csl", "?")
+        GetTcxoLock = GetDouble("Csl", "?")
+        If Not pAck Then GetTcxoLock = -1
     End Function
 
     Public Function GetPLLLock() As Double
-        Return GetDouble("Czs", "?")
+        GetPLLLock = GetDouble("Czs", "?")
+        If Not pAck Then GetPLLLock = -1
     End Function
 
     Public Function GetRxOscLock() As Double
-        Return GetDouble("Rsi", "?")
+        GetRxOscLock = GetDouble("Rsi", "?")
+        If Not pAck Then GetRxOscLock = -1
     End Function
 
     Public Function GetTxOscLock() As Double
-        Return GetDouble("Tsi", "?")
+        GetTxOscLock = GetDouble("Tsi", "?")
+        If Not pAck Then GetTxOscLock = -1
     End Function
 
     Public Function GetRxSynLock() As Double
-        Return GetDouble("Rsp", "?")
+        GetRxSynLock = GetDouble("Rsp", "?")
+        If Not pAck Then GetRxSynLock = -1
     End Function
 
     Public Function GetTxSynLock() As Double
-        Return GetDouble("Tsp", "?")
+        GetTxSynLock = GetDouble("Tsp", "?")
+        If Not pAck Then GetTxSynLock = -1
     End Function
 
     Public Function GetVoltp5() As Double
