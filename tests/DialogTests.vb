@@ -94,6 +94,8 @@ Public Class DialogTests
             Dim TxEn As Point = Probe.TxEn.PointToScreen(New Point(8, Probe.TxEn.Height \ 2))
             Dim PortDown As Point = Probe.ComPrt.PointToScreen(New Point(Probe.ComPrt.Width - 6, Probe.ComPrt.Height - 5))
             Dim OK As Point = Probe.OK.PointToScreen(New Point(Probe.OK.Width \ 2, 3))
+            ' Shown with no driver, Test has no link to try.
+            Probe.bTst.PerformClick()
             Probe.Close()
             Dim Started As Process = Program("cfg")
             Assert.True(WaitFor("^Serial port error$"))

@@ -39,6 +39,11 @@ Public Class LCUConf
 
     Private Sub bTst_Click(sender As Object, e As EventArgs) Handles bTst.Click
 
+        ' Without a unit there is no link to test.
+        If IsNothing(LCU_P) Then
+            Return
+        End If
+
         Dim sPort As String = ComNam.Text
         Dim iPortNo As Integer = Convert.ToInt32(ComPrt.Value)
         Dim iAddr As Integer = Convert.ToInt32(ComAdr.Value)
