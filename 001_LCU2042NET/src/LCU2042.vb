@@ -150,6 +150,8 @@ Public Class LCU2042
             Settings.Save("Addr", Conf.ComAdr.Value)
             Settings.Save("MouseSelect", Conf.MouSel.Checked)
             Settings.Save("TxEnable", Conf.TxEn.Checked)
+            ' Application.Exit closes this form, and Main_Closed would save the old link over these.
+            RemoveHandler MyBase.Closed, AddressOf Main_Closed
             Application.Exit()
             End
         Else
