@@ -41,6 +41,7 @@ Public Class Digits
                 pDigit = value
                 Dim i As Integer
                 For i = 1 To pCount - pDigit
+                    k(i).TabStop = True
                     If k(i).text <> "_" Then
                         k(i).Forecolor = pFColor
                         k(i).Refresh()
@@ -152,12 +153,12 @@ Public Class Digits
 
     ''' <summary>
     ''' Returns False only for an index outside 1 to Count; otherwise the index may be moved up, at
-    ''' least to the first figure shown.
+    ''' least to the first figure shown, but not past the last box before the fixed trailing ones.
     ''' </summary>
     Public Function SetFocus(ByVal Index As Integer, ByVal Status As Boolean) As Boolean
         If Index < 1 Or Index > pCount Then Return False
-        If pDigit > 0 And Index < pDigit Then Index = pDigit
         If Index < GetFirst() Then Index = GetFirst()
+        If pDigit > 0 And Index > pCount - pDigit Then Index = pCount - pDigit
         Focus(k(Index), Status)
         Return True
     End Function
