@@ -410,6 +410,12 @@ Public Class LCU2042_P
 
     End Function
 
+    Private Function GetLock(Cmd As String) As Double
+        ' 0 means locked, so no reply or a "#" reading gives -1 instead.
+        GetLock = GetDouble(Cmd, "?")
+        If Not pAck Then GetLock = -1
+    End Function
+
     Private Function GetBoolean(Cmd As String, Dat As String) As Boolean
         Dim rc As String = CType(CmdProcess(pState.ADR, Cmd, Dat, 500), String)
         ' Reply "1" maps to False and anything else to True, including no reply.
@@ -669,33 +675,27 @@ Public Class LCU2042_P
     End Function
 
     Public Function GetTcxoLock() As Double
-        GetTcxoLock = GetDouble("Csl", "?")
-        If Not pAck Then GetTcxoLock = -1
+        Return GetLock("Csl")
     End Function
 
     Public Function GetPLLLock() As Double
-        GetPLLLock = GetDouble("Czs", "?")
-        If Not pAck Then GetPLLLock = -1
+        Return GetLock("Czs")
     End Function
 
     Public Function GetRxOscLock() As Double
-        GetRxOscLock = GetDouble("Rsi", "?")
-        If Not pAck Then GetRxOscLock = -1
+        Return GetLock("Rsi")
     End Function
 
     Public Function GetTxOscLock() As Double
-        GetTxOscLock = GetDouble("Tsi", "?")
-        If Not pAck Then GetTxOscLock = -1
+        Return GetLock("Tsi")
     End Function
 
     Public Function GetRxSynLock() As Double
-        GetRxSynLock = GetDouble("Rsp", "?")
-        If Not pAck Then GetRxSynLock = -1
+        Return GetLock("Rsp")
     End Function
 
     Public Function GetTxSynLock() As Double
-        GetTxSynLock = GetDouble("Tsp", "?")
-        If Not pAck Then GetTxSynLock = -1
+        Return GetLock("Tsp")
     End Function
 
     Public Function GetVoltp5() As Double
