@@ -107,8 +107,6 @@ Public Class LCU2042_P
 
     Public Function Open(Name As String, Port As Integer, Speed As Integer, Adr As Byte) As Boolean
         Close()
-        pSerCom.PortName = "/dev/ttyS" & Port.ToString
-        pSerCom.PortName = "COM" & Port.ToString
         ' The name is Name followed by the number, e.g. "COM" and 3 give "COM3".
         pSerCom.PortName = Name & Port.ToString
         pSerCom.BaudRate = Speed
@@ -269,9 +267,9 @@ Public Class LCU2042_P
 
     Private Function MsgSet(Adr As Byte, Cmd As String, Dat As String) As Boolean
 
-        Dim String_Renamed As String = ""
+        Dim Msg As String = ""
         Dim Sadr As String = Chr(Adr)
-        Dim Xor_Renamed As Byte = 0
+        Dim Cks As Byte = 0
         Dim cnt As Integer
 
         ' When the port is closed nothing is sent. MsgGet then returns "" too, so callers see pAck
@@ -281,21 +279,21 @@ Public Class LCU2042_P
         End If
 
         ' command
-        String_Renamed = String_Renamed & STX
-        String_Renamed = String_Renamed & Sadr
-        String_Renamed = String_Renamed & Cmd
-        String_Renamed = String_Renamed & Dat
-        String_Renamed = String_Renamed & ETX
+        Msg = Msg & STX
+        Msg = Msg & Sadr
+        Msg = Msg & Cmd
+        Msg = Msg & Dat
+        Msg = Msg & ETX
 
         ' cksum
-        For cnt = 1 To Len(String_Renamed)
+        For cnt = 1 To Len(Msg)
             ' XOR over every character from STX through ETX inclusive.
-            Xor_Renamed = Asc(Mid(String_Renamed, cnt, 1)) Xor Xor_Renamed
+            Cks = Asc(Mid(Msg, cnt, 1)) Xor Cks
         Next cnt
-        String_Renamed = String_Renamed & Chr(Xor_Renamed)
+        Msg = Msg & Chr(Cks)
 
         'send
-        pSerCom.Write(String_Renamed)
+        pSerCom.Write(Msg)
 
         'return
         Return True
@@ -306,7 +304,7 @@ Public Class LCU2042_P
 
         Dim Ris As String = ""
         ' Number of read attempts. A Delay of 500 gives 6 attempts of 100 ms, and 1000 gives 11.
-        Dim Loop_Renamed As Integer = Int(Delay / READTO) + 1
+        Dim Tries As Integer = Int(Delay / READTO) + 1
 
         If Not pSerCom.IsOpen Then
             Return Ris
@@ -321,8 +319,8 @@ Public Class LCU2042_P
                 Ris = Ris & Chr(pSerCom.ReadChar)
             Catch
                 ' Each timeout uses up one attempt. When the attempts run out, the result is "".
-                Loop_Renamed = Loop_Renamed - 1
-                If Loop_Renamed = 0 Then
+                Tries = Tries - 1
+                If Tries = 0 Then
                     Return ""
                 Else
                     Continue Do
@@ -340,52 +338,52 @@ Public Class LCU2042_P
         CmdSet = MsgGet(Delay)
     End Function
 
-    Private Function CmdProcess(Adr As Byte, Cmd As String, Dat As String, Delay As Integer)
+    Private Function CmdProcess(Adr As Byte, Cmd As String, Dat As String, Delay As Integer) As String
 
-        Dim Fun As String = ""
+        Dim Reply As String = ""
         Dim Pos As Integer
         ' Offset of the data part. ReadTo and Mid are 1-based past the ACK/NAK character, address
         ' and command.
         Dim Gap As Integer = Len(Cmd) + 3
 
-        Dim R_Renamed As String = CmdSet(Adr, Cmd, Dat, Delay)
+        Dim Frame As String = CmdSet(Adr, Cmd, Dat, Delay)
 
         ' An empty reply leaves pAck False.
         pAck = False
 
-        If R_Renamed = "" Then
+        If Frame = "" Then
             CmdProcess = ""
             Exit Function
         End If
 
         ' ACK or NAK is looked for before ETX only, as the checksum after it may have either code.
-        Pos = R_Renamed.IndexOf(NCK, 0, Len(R_Renamed) - 2)
+        Pos = Frame.IndexOf(NCK, 0, Len(Frame) - 2)
         If Pos >= 0 Then
             Gap = Gap + Pos
             pAck = False
             ' Keeps the data and drops ETX and the checksum. For ACK "1RFf1200000000" ETX cksum,
             ' Pos 0, Gap 6 and length 17-7=10 give "1200000000".
-            Fun = Mid(R_Renamed, Gap, Len(R_Renamed) - Gap - 1)
+            Reply = Mid(Frame, Gap, Len(Frame) - Gap - 1)
         End If
 
         'pos
-        Pos = R_Renamed.IndexOf(ACK, 0, Len(R_Renamed) - 2)
+        Pos = Frame.IndexOf(ACK, 0, Len(Frame) - 2)
         If Pos >= 0 Then
             Gap = Gap + Pos
             pAck = True
-            Fun = Mid(R_Renamed, Gap, Len(R_Renamed) - Gap - 1)
+            Reply = Mid(Frame, Gap, Len(Frame) - Gap - 1)
         End If
 
-        CmdProcess = Fun
+        CmdProcess = Reply
 
     End Function
 
     Private Function GetString(Cmd As String, Dat As String) As String
-        GetString = CType(CmdProcess(pState.ADR, Cmd, Dat, 500), String)
+        GetString = CmdProcess(pState.ADR, Cmd, Dat, 500)
     End Function
 
     Private Function GetLong(Cmd As String, Dat As String) As Long
-        Dim tmp As String = CType(CmdProcess(pState.ADR, Cmd, Dat, 500), String)
+        Dim tmp As String = CmdProcess(pState.ADR, Cmd, Dat, 500)
         ' No reply has left pAck False; as in GetDouble, it gives 0.
         If tmp = "" Then Return Nothing
         GetLong = CType(tmp, Int64)
@@ -395,7 +393,7 @@ Public Class LCU2042_P
 
         Dim tmp As String
 
-        tmp = CType(CmdProcess(pState.ADR, Cmd, Dat, 500), String)
+        tmp = CmdProcess(pState.ADR, Cmd, Dat, 500)
 
         If tmp = "" Then
             pAck = False
@@ -417,7 +415,7 @@ Public Class LCU2042_P
     End Function
 
     Private Function GetBoolean(Cmd As String, Dat As String) As Boolean
-        Dim rc As String = CType(CmdProcess(pState.ADR, Cmd, Dat, 500), String)
+        Dim rc As String = CmdProcess(pState.ADR, Cmd, Dat, 500)
         ' Reply "1" maps to False and anything else to True, including no reply.
         If rc = "1" Then
             GetBoolean = False
@@ -428,7 +426,7 @@ Public Class LCU2042_P
 
     Private Function _GetId() As String
         ' Uses its own fixed address and a 1000 ms wait, i.e. 11 read attempts.
-        pState.VER = CType(CmdProcess(111, "0", "?", 1000), String)
+        pState.VER = CmdProcess(111, "0", "?", 1000)
         Return pState.VER
     End Function
 
@@ -594,20 +592,20 @@ Public Class LCU2042_P
     End Function
 
     Private Function _GetTxGainMin(Num As Byte) As Double
-        Dim Gren As Double
+        Dim GMin As Double
         If Num = 0 Then
             pState.TX_GMin(Num) = GetDouble("TGi", ">")
         Else
-            Gren = GetDouble("TGg", ">")
+            GMin = GetDouble("TGg", ">")
             ' A reported minimum of -81 is stored as -23, and -66 as -8. Other values pass through
             ' unchanged.
-            If Gren = -81 Then
-                Gren = -23
+            If GMin = -81 Then
+                GMin = -23
             End If
-            If Gren = -66 Then
-                Gren = -8
+            If GMin = -66 Then
+                GMin = -8
             End If
-            pState.TX_GMin(Num) = Gren
+            pState.TX_GMin(Num) = GMin
         End If
         Return pState.TX_GMin(Num)
     End Function

@@ -5,7 +5,7 @@ Public Class LCUState
     ''' <summary>
     ''' Any state other than 0 or 1 shows "???".
     ''' </summary>
-    Private Function Locked(State As Integer)
+    Private Function Locked(State As Integer) As String
         If State = 0 Then
             Return "LCK"
         ElseIf State = 1 Then
