@@ -19,19 +19,16 @@ Public Class LCU2042
     Private Const DIRSTR As String = "DIR"
     Private Const INVSTR As String = "INV"
     Private Sub FrqRxChanged(ByVal Freq As Long)
-        Dim Err As Boolean
-        Err = LCU_P.SetRxFreq(Freq)
-        StatusCaption(False, Not Err)
+        Dim Ok As Boolean
+        Ok = LCU_P.SetRxFreq(Freq)
+        StatusCaption(False, Not Ok)
     End Sub
     Private Sub FrqTxChanged(ByVal Freq As Long)
-        Dim Err As Boolean
-        Err = LCU_P.SetTxFreq(Freq)
-        StatusCaption(False, Not Err)
+        Dim Ok As Boolean
+        Ok = LCU_P.SetTxFreq(Freq)
+        StatusCaption(False, Not Ok)
     End Sub
-    ''' <summary>
-    ''' Runs on a single click.
-    ''' </summary>
-    Private Sub StsCom_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StsCom.Click
+    Private Sub StsCom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StsCom.Click
         Config(0)
         StatusCaption(False, False)
     End Sub
@@ -39,34 +36,34 @@ Public Class LCU2042
         Status()
     End Sub
     Private Sub StsRIF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StsRIF.Click
-        Dim Err As Boolean
-        Err = LCU_P.SetRxIF70(Not LCU_P.GetRxIF70())
+        Dim Ok As Boolean
+        Ok = LCU_P.SetRxIF70(Not LCU_P.GetRxIF70())
         StatusPanel()
-        StatusCaption(False, Not Err)
+        StatusCaption(False, Not Ok)
     End Sub
     Private Sub StsRIn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StsRIn.Click
-        Dim Err As Boolean
-        Err = LCU_P.SetRxSInv(Not LCU_P.GetRxSInv())
+        Dim Ok As Boolean
+        Ok = LCU_P.SetRxSInv(Not LCU_P.GetRxSInv())
         StatusPanel()
-        StatusCaption(False, Not Err)
+        StatusCaption(False, Not Ok)
     End Sub
     Private Sub StsTIF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StsTIF.Click
-        Dim Err As Boolean
-        Err = LCU_P.SetTxIF70(Not LCU_P.GetTxIF70())
+        Dim Ok As Boolean
+        Ok = LCU_P.SetTxIF70(Not LCU_P.GetTxIF70())
         StatusPanel()
-        StatusCaption(False, Not Err)
+        StatusCaption(False, Not Ok)
     End Sub
     Private Sub StsTIn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StsTIn.Click
-        Dim Err As Boolean
-        Err = LCU_P.SetTxSInv(Not LCU_P.GetTxSInv())
+        Dim Ok As Boolean
+        Ok = LCU_P.SetTxSInv(Not LCU_P.GetTxSInv())
         StatusPanel()
-        StatusCaption(False, Not Err)
+        StatusCaption(False, Not Ok)
     End Sub
     Private Sub StsAtt_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StsAtt.CheckedChanged
-        Dim Err As Boolean
-        Err = LCU_P.SetTxAttOut(StsAtt.Checked)
+        Dim Ok As Boolean
+        Ok = LCU_P.SetTxAttOut(StsAtt.Checked)
         StatusPanel()
-        StatusCaption(False, Not Err)
+        StatusCaption(False, Not Ok)
     End Sub
     Private Sub TrkRx_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrkRx.Scroll
         ' Dividing by 10 undoes the track bar scaling, so 125 sends 12.5.
@@ -85,14 +82,14 @@ Public Class LCU2042
         StatusCaption(False, False)
     End Sub
     Private Sub MemProcess(ByVal num As Integer)
-        Dim Err As Boolean
+        Dim Ok As Boolean
         ' Only Shift alone saves; Shift with another modifier loads. A save leaves the caption and
         ' controls untouched.
         If Control.ModifierKeys = Keys.Shift Then
-            Err = LCU_P.SaveMemory(num)
+            Ok = LCU_P.SaveMemory(num)
         Else
-            Err = LCU_P.LoadMemory(num)
-            StatusCaption(True, Not Err)
+            Ok = LCU_P.LoadMemory(num)
+            StatusCaption(True, Not Ok)
             StatusState()
             StatusTrack()
             StatusPanel()
@@ -225,8 +222,8 @@ Public Class LCU2042
         If LCU_P.GetTxIF70() = True Then StsTIF.Text = StsTIF.Text & F70STR Else StsTIF.Text = StsTIF.Text & F14STR
         StsTIn.Visible = LCU_P.GetTxEnable()
         If LCU_P.GetTxSInv() = True Then StsTIn.Text = INVSTR Else StsTIn.Text = DIRSTR
-        Dim Temp As String = "Tx output attenuator: "
-        If LCU_P.GetTxAttOut() = True Then Tooltip.SetToolTip(StsAtt, Temp & "15dB") Else Tooltip.SetToolTip(StsAtt, Temp & "OFF")
+        Dim AttTip As String = "Tx output attenuator: "
+        If LCU_P.GetTxAttOut() = True Then Tooltip.SetToolTip(StsAtt, AttTip & "15dB") Else Tooltip.SetToolTip(StsAtt, AttTip & "OFF")
     End Sub
     Private Sub Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim Args As String() = Environment.GetCommandLineArgs()
@@ -289,14 +286,14 @@ Public Class LCU2042
         Tooltip.InitialDelay = 500
         Tooltip.ReshowDelay = 500
         Tooltip.ShowAlways = True
-        Dim Str1 As String = "Memory "
-        Dim Str2 As String = " - Click with SHIFT to save"
+        Dim MemTip As String = "Memory "
+        Dim SaveTip As String = " - Click with SHIFT to save"
         ' The boot setup is kept in memory 0.
-        Tooltip.SetToolTip(Mem0, Str1 & "0" & Str2 & "(Boot setup)")
-        Tooltip.SetToolTip(Mem1, Str1 & "1" & Str2)
-        Tooltip.SetToolTip(Mem2, Str1 & "2" & Str2)
-        Tooltip.SetToolTip(Mem3, Str1 & "3" & Str2)
-        Tooltip.SetToolTip(Mem4, Str1 & "4" & Str2)
+        Tooltip.SetToolTip(Mem0, MemTip & "0" & SaveTip & "(Boot setup)")
+        Tooltip.SetToolTip(Mem1, MemTip & "1" & SaveTip)
+        Tooltip.SetToolTip(Mem2, MemTip & "2" & SaveTip)
+        Tooltip.SetToolTip(Mem3, MemTip & "3" & SaveTip)
+        Tooltip.SetToolTip(Mem4, MemTip & "4" & SaveTip)
 
         StatusCaption(False, False)
         StatusState()
