@@ -97,7 +97,7 @@ Public Module Ui
 
     ''' <summary>The boxes of a Digits control, first to last.</summary>
     Public Function Boxes(ByVal Digits As RxControl.Digits) As TextBox()
-        Return CType(Field(Digits, "k"), Collection).Cast(Of TextBox)().ToArray()
+        Return CType(Field(Digits, "Boxes"), Collection).Cast(Of TextBox)().ToArray()
     End Function
 
     Public Function Shown(ByVal Digits As RxControl.Digits) As String

@@ -7,7 +7,7 @@ Public Class Digits
     Private Declare Function HideCaret Lib "user32" (ByVal hWnd As IntPtr) As Int32
     ' Members
     Private Holder As TextBox
-    Private k As New Collection
+    Private Boxes As New Collection
     Private oSelected = Nothing
     Private bLocked = New Object
     Private bEnabled As Boolean = True
@@ -41,18 +41,18 @@ Public Class Digits
                 pDigit = value
                 Dim i As Integer
                 For i = 1 To pCount - pDigit
-                    k(i).TabStop = True
-                    If k(i).text <> "_" Then
-                        k(i).Forecolor = pFColor
-                        k(i).Refresh()
+                    Boxes(i).TabStop = True
+                    If Boxes(i).text <> "_" Then
+                        Boxes(i).Forecolor = pFColor
+                        Boxes(i).Refresh()
                     End If
                 Next
                 ' Fixed trailing digits read as 0, cannot be tabbed to and are drawn gray.
                 For i = pCount - pDigit + 1 To pCount
-                    k(i).TabStop = False
-                    k(i).Forecolor = Color.DimGray
-                    k(i).Text = "0"
-                    k(i).Refresh()
+                    Boxes(i).TabStop = False
+                    Boxes(i).Forecolor = Color.DimGray
+                    Boxes(i).Text = "0"
+                    Boxes(i).Refresh()
                 Next
             End If
         End Set
@@ -112,9 +112,9 @@ Public Class Digits
         Dim i As Integer
         Dim x As Integer = Left
         For i = 1 To Count
-            k.Add(AddDigit(Form.Controls, Top, x, digitFont, dx, dy))
-            k(i).TabIndex = TabIndex - 1 + i
-            k(i).TabStop = True
+            Boxes.Add(AddDigit(Form.Controls, Top, x, digitFont, dx, dy))
+            Boxes(i).TabIndex = TabIndex - 1 + i
+            Boxes(i).TabStop = True
             If pBorder Then
                 ' Each step is a box width less 2 pixels with borders or 4 without, so
                 ' neighbouring boxes overlap.
@@ -125,7 +125,7 @@ Public Class Digits
         Next
 
         ' Set default values
-        oSelected = k(1)
+        oSelected = Boxes(1)
         ' These override the property defaults; 4 boxes allow 0 to 9999.
         MaxValue = Math.Pow(10, Count) - 1
         MinValue = 0
@@ -143,7 +143,7 @@ Public Class Digits
             Form.Controls.Add(Mark(i))
             Mark(i).Height = Math.Max(Int(nSize.Width / 10), 2)
             Mark(i).Width = Mark(i).Height
-            Mark(i).Left = k(n).Left - (Mark(i).Width - 1) / 2 + 1
+            Mark(i).Left = Boxes(n).Left - (Mark(i).Width - 1) / 2 + 1
             Mark(i).Top = Top + nSize.Height - Mark(i).Height * 2 - 4
             Mark(i).BackColor = pFColor
             Mark(i).Visible = False
@@ -159,7 +159,7 @@ Public Class Digits
         If Index < 1 Or Index > pCount Then Return False
         If Index < GetFirst() Then Index = GetFirst()
         If pDigit > 0 And Index > pCount - pDigit Then Index = pCount - pDigit
-        Focus(k(Index), Status)
+        Focus(Boxes(Index), Status)
         Return True
     End Function
 
@@ -217,7 +217,7 @@ Public Class Digits
     ' Sets enable and disable mode
     Private Function SetEnabled(ByVal value As Boolean) As Boolean
         For i = 1 To pCount
-            k(i).enabled = value
+            Boxes(i).enabled = value
         Next
         If bDotMarks Then
             For i = 0 To Mark.Count() - 1
@@ -235,7 +235,6 @@ Public Class Digits
     ' Get value
     Private Function GetValue() As Long
         Dim v As Long = 0
-        Dim d As Long = 0
         Dim i As Integer
         Dim s As Char
 
@@ -243,7 +242,7 @@ Public Class Digits
         ' after it counts as 0. The sign comes from the first "+" or "-" box, so "__-42" reads
         ' -42.
         For i = GetFirst() To pCount
-            s = Left(k(i).text, 1)
+            s = Left(Boxes(i).text, 1)
             If s = "_" Then s = "0"
             v = v * 10 + Val(s)
         Next
@@ -251,7 +250,7 @@ Public Class Digits
         If bSigned Then
             i = GetSign()
             If i Then
-                If Left(k(i).text, 1) = "-" Then
+                If Left(Boxes(i).text, 1) = "-" Then
                     v = -1 * v
                 End If
             End If
@@ -294,23 +293,23 @@ Public Class Digits
             ' value still shows a units digit.
             If p <= pDigit + 1 Then
                 ' Fixed trailing boxes keep the gray set by EndDigit; only their text is replaced.
-                If p > pDigit Then k(pCount + 1 - p).ForeColor = pFColor
-                k(pCount + 1 - p).Text = a
+                If p > pDigit Then Boxes(pCount + 1 - p).ForeColor = pFColor
+                Boxes(pCount + 1 - p).Text = a
             Else
                 ' Leading zeros become "_" drawn in the back color, so they do not show. In signed
                 ' mode the first of them holds the sign instead.
                 If c = 0 And a = 0 Then
                     If n And bSigned Then
-                        k(pCount + 1 - p).ForeColor = pFColor
-                        k(pCount + 1 - p).Text = s
+                        Boxes(pCount + 1 - p).ForeColor = pFColor
+                        Boxes(pCount + 1 - p).Text = s
                         n = False
                     Else
-                        k(pCount + 1 - p).ForeColor = pBColor
-                        k(pCount + 1 - p).Text = "_"
+                        Boxes(pCount + 1 - p).ForeColor = pBColor
+                        Boxes(pCount + 1 - p).Text = "_"
                     End If
                 Else
-                    k(pCount + 1 - p).ForeColor = pFColor
-                    k(pCount + 1 - p).Text = a
+                    Boxes(pCount + 1 - p).ForeColor = pFColor
+                    Boxes(pCount + 1 - p).Text = a
                 End If
             End If
         Next
@@ -376,7 +375,7 @@ Public Class Digits
     Private Function GetFirst() As Integer
         Dim i As Integer
         For i = 1 To pCount
-            If IsFigure(k(i)) Then Return i
+            If IsFigure(Boxes(i)) Then Return i
         Next
         ' With no figure shown, the last box is used.
         Return pCount
@@ -385,7 +384,7 @@ Public Class Digits
     Private Function GetSign() As Integer
         Dim i As Integer
         For i = 1 To pCount
-            If IsSign(k(i)) Then Return i
+            If IsSign(Boxes(i)) Then Return i
         Next
         Return 0
     End Function
@@ -396,7 +395,7 @@ Public Class Digits
         ' Only editable boxes are searched, so fixed trailing boxes and foreign controls give 0
         ' and are ignored by Click and MouseHover.
         For i = 1 To pCount - pDigit
-            If k(i).handle = sender.handle Then Return i
+            If Boxes(i).handle = sender.handle Then Return i
         Next
         Return 0
     End Function
@@ -421,7 +420,7 @@ Public Class Digits
         If i = GetFirst() And Not Up Then
             If Left(sender.text, 1) = "1" And pCount - i > pDigit Then
                 i = i + 1
-                oSelected = k(i)
+                oSelected = Boxes(i)
                 Focus(sender, False)
             End If
         End If
@@ -445,7 +444,7 @@ Public Class Digits
         ' A signed control gives one box to the sign, so its magnitude stays below 10^(Count - 1):
         ' with 5 boxes that is 9999 signed and 99999 unsigned. An out-of-range step changes
         ' nothing but still counts as handled.
-        If (Not bSigned And Math.Abs(v) >= Math.Pow(10, pCount - 0)) Or (bSigned And Math.Abs(v) >= Math.Pow(10, pCount - 1)) Then 'Out of range
+        If (Not bSigned And Math.Abs(v) >= Math.Pow(10, pCount)) Or (bSigned And Math.Abs(v) >= Math.Pow(10, pCount - 1)) Then 'Out of range
             Return True
         End If
         If Not bSigned And v < 0 Then Return True
@@ -483,9 +482,9 @@ Public Class Digits
             End If
             i = i - 1
             If i >= s Then
-                Focus(k(i), True)
+                Focus(Boxes(i), True)
             Else
-                Focus(k(e), True)
+                Focus(Boxes(e), True)
             End If
         Else
             If Ends Then
@@ -493,9 +492,9 @@ Public Class Digits
             End If
             i = i + 1
             If i <= e Then
-                Focus(k(i), True)
+                Focus(Boxes(i), True)
             Else
-                Focus(k(s), True)
+                Focus(Boxes(s), True)
             End If
         End If
         Return True
