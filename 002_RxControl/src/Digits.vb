@@ -103,7 +103,7 @@ Public Class Digits
         pBorder = Border
         Holder = AddHolder(Form.Controls)
 
-        Dim digitFont As New Font("Courrier New", Size, FontStyle.Bold)
+        Dim digitFont As New Font("Courier New", Size, FontStyle.Bold)
         Dim nSize As Size = TextRenderer.MeasureText("8", digitFont)
         ' At font size 22 each box is the width of "8" less Int(22 / 2.2) = 10 pixels.
         Dim dx As Integer = nSize.Width - Int(Size / 2.2)
@@ -168,7 +168,7 @@ Public Class Digits
         ' Offscreen hidden box that takes the selection when a digit box is deselected.
         Dim ret As New TextBox
         Form.Add(ret)
-        ret.Font = New Font("Courrier New", 8)
+        ret.Font = New Font("Courier New", 8)
         ret.BackColor = Color.Black
         ret.ForeColor = Color.Black
         ret.MaxLength = 1
