@@ -358,17 +358,17 @@ Public Class Digits
 
     ' Check if current value is a figure
     Private Function IsFigure(ByVal sender As TextBox) As Boolean
-        Dim i As Char
-        i = Left(sender.Text, 1)
-        If i <> "_" And i <> "+" And i <> "-" Then Return True
+        Dim c As Char
+        c = Left(sender.Text, 1)
+        If c <> "_" And c <> "+" And c <> "-" Then Return True
         Return False
     End Function
 
     ' Check if current value is a sign
     Private Function IsSign(ByVal sender As TextBox) As Boolean
-        Dim i As Char
-        i = Left(sender.Text, 1)
-        If i = "+" Or i = "-" Then Return True
+        Dim c As Char
+        c = Left(sender.Text, 1)
+        If c = "+" Or c = "-" Then Return True
         Return False
     End Function
 
